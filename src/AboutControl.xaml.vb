@@ -4,7 +4,7 @@ Imports Windows.UI.Xaml.Controls.Primitives
 Public NotInheritable Class AboutControl
     Inherits UserControl
 
-    Public Sub Initialize()
+    Public Sub New()
         InitializeComponent()
     End Sub
 

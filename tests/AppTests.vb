@@ -31,4 +31,12 @@ Public Class AppTests
                       "Launcher: http://www.privacy.example/policy/privacypolicy.htm", "MainPage", "Suspended"},
                      Run("settings", "プライバシーポリシー"))
     End Sub
+
+    <Fact>
+    Public Sub AboutPanelOpensOnTheRightAndBackReturnsToSettings()
+        Assert.Equal({"MainPage", "Settings: このアプリについて | プライバシーポリシー", "MainPage",
+                      "MainPage", "Popup AboutControl Left=1020 Width=346",
+                      "Settings: このアプリについて | プライバシーポリシー", "MainPage", "Suspended"},
+                     Run("settings", "このアプリについて", "backButton"))
+    End Sub
 End Class

@@ -43,7 +43,7 @@ Public NotInheritable Class App
         Dim rootFrame As Frame = CType(Window.Current.Content, Frame)
 
         'Page構築はここから
-        SettinsgLoad()
+        SettingsLoad()
 
         If ( rootFrame Is Nothing) Then
             ' Create a Frame to act as the navigation context and navigate to the first page
@@ -86,9 +86,9 @@ Public NotInheritable Class App
     ''' Registers the settings charm handler for the current view, before the user can open the
     ''' pane.
     ''' </summary>
-    Sub SettinsgLoad()
-        Dim setiingsPane As SettingsPane = SettingsPane.GetForCurrentView()
-        AddHandler setiingsPane.CommandsRequested, AddressOf onCommandsRequested
+    Sub SettingsLoad()
+        Dim settingsPane As SettingsPane = SettingsPane.GetForCurrentView()
+        AddHandler settingsPane.CommandsRequested, AddressOf onCommandsRequested
     End Sub
 
     ''' <summary>

@@ -132,15 +132,15 @@ Public NotInheritable Class App
 
         ' SettingsFlyoutが起動しているときにコマンドが再利用されると
         ' SettingsFlyoutが閉じられてしまうので、Popupコントロールを使って表示する
-        Dim flyLabout = New Popup() With {.IsLightDismissEnabled = True, .Width = DEFAULT_WIDTH, .Height = Window.Current.Bounds.Height}
+        Dim aboutPopup = New Popup() With {.IsLightDismissEnabled = True, .Width = DEFAULT_WIDTH, .Height = Window.Current.Bounds.Height}
         ' The control gets the popup's size so it fills the whole panel.
         Dim myControl As AboutControl = New AboutControl() With {.Width = DEFAULT_WIDTH, .Height = Window.Current.Bounds.Height}
-        flyLabout.Child = myControl
+        aboutPopup.Child = myControl
         ' On a 1366-pixel-wide window the left edge is 1366 - 346 = 1020, pinning the panel to the
         ' right edge.
-        flyLabout.SetValue(Canvas.LeftProperty, Window.Current.Bounds.Width - DEFAULT_WIDTH)
-        flyLabout.SetValue(Canvas.TopProperty, 0)
-        flyLabout.IsOpen = True
+        aboutPopup.SetValue(Canvas.LeftProperty, Window.Current.Bounds.Width - DEFAULT_WIDTH)
+        aboutPopup.SetValue(Canvas.TopProperty, 0)
+        aboutPopup.IsOpen = True
     End Sub
 
     Private Async Sub PrivacyPolicyShow()

@@ -21,7 +21,7 @@ Public NotInheritable Class App
     ''' </summary>
     Private Const SID_About As String = "About" 'SettingsCommand id
     Private Const SLB_About As String = "このアプリについて"
-    Private Const PRIVACY_ABOUT As String = "プライバシーポリシー"
+    Private Const PRIVACY_POLICY As String = "プライバシーポリシー"
 #End Region
 
     ''' <summary>
@@ -107,7 +107,7 @@ Public NotInheritable Class App
             Dim PrivacyPolicy As SettingsCommand
             ' Here the Id and label are the same string, so renaming the label also changes the Id
             ' matched below.
-            PrivacyPolicy = New SettingsCommand(PRIVACY_ABOUT, PRIVACY_ABOUT, eventHandler)
+            PrivacyPolicy = New SettingsCommand(PRIVACY_POLICY, PRIVACY_POLICY, eventHandler)
             args.Request.ApplicationCommands.Add(PrivacyPolicy)
 
         End If
@@ -120,7 +120,7 @@ Public NotInheritable Class App
         Select Case selectedCommand.Id.ToString
             Case SID_About
                 ShowAbout()
-            Case PRIVACY_ABOUT
+            Case PRIVACY_POLICY
                 PrivacyPolicyShow()
         End Select
     End Sub

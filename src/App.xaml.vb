@@ -145,6 +145,6 @@ Public NotInheritable Class App
 
     Private Async Sub PrivacyPolicyShow()
         ' Opens the policy in the default browser while the app keeps running.
-        Dim success As Boolean = Await Launcher.LaunchUriAsync(New Uri("http://www.privacy.example/policy/privacypolicy.htm"))
+        Await Launcher.LaunchUriAsync(New Uri("http://www.privacy.example/policy/privacypolicy.htm"))
     End Sub
 End Class
